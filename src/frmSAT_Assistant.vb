@@ -11,7 +11,7 @@ Public Class frmSAT_Assistant
     ''' test holds at most 100 problems.
     ''' </summary>
     Public Shared ProblemLabel(0 To 100) As Label
-    Public Shared TestType(0 To 3) As String
+    Public Shared TestType(0 To 1) As String
     ''' <summary>
     ''' The second index 0 to 4 maps to options A to E, in the same order as the captions " (A) " to
     ''' " (E) ".
@@ -48,7 +48,7 @@ Public Class frmSAT_Assistant
     ''' the next review load.
     ''' </summary>
     Public Shared RetrieveFailedProblems As Boolean = False
-    Protected Const SQL_CONNECTION_STRING As String = "server=db.example; database=SATAssist_DB; user id=YOUR_DB_USER; password=YOUR_DB_PASSWORD; Connect Timeout=30;"
+    Friend Shared ReadOnly SQL_CONNECTION_STRING As String = System.Configuration.ConfigurationManager.ConnectionStrings("SATAssist_DB").ConnectionString
     Private ConnectionString As String = SQL_CONNECTION_STRING
     Private Mode As String = "Update"
 
