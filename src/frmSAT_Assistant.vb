@@ -157,6 +157,8 @@ Public Class frmSAT_Assistant
             ReDim Correct_Answer(100)
             ReDim ModGlobal.LevelProblem(100)
             ReDim ModGlobal.TopicProblem(100)
+            ReDim ModGlobal.ProblemTime(100)
+            ReDim ModGlobal.AnswerStatus(100)
             pnlTestPanel.Controls.Clear()
             frmTimeSpent.Close()
 
@@ -1245,10 +1247,11 @@ ActiveProblemAbove:
                                 End If
 
 
-                                ' ProblemTime is topped up and StartProblem moved on each pass, so
+                                ' ProblemTime is topped up and StartProblem moved to the same instant on each pass, so
                                 ' ProblemTime always holds the running total for this problem.
-                                ProblemTime(y) = ProblemTime(y) + DateAndTime.Timer - StartProblem
-                                ModGlobal.StartProblem = DateAndTime.Timer
+                                Dim PassTime As Double = DateAndTime.Timer
+                                ProblemTime(y) = ProblemTime(y) + PassTime - StartProblem
+                                ModGlobal.StartProblem = PassTime
 
                                 ' Only one stage can fire per pass, and a later stage only fires
                                 ' after the earlier stage's flag is set. Stage one beeps 3 times,
