@@ -453,7 +453,7 @@ Public Class frmSAT_Assistant
         downloadOnce = True
 
         ' The loop runs again only after a MySqlException while ConnectionString differs from the
-        ' constant. ConnectionString is private and is only set from that constant, so in practice
+        ' setting. ConnectionString is private and is only set from that setting, so in practice
         ' one pass ends the loop.
         Do While downloadOnce = True
             Try

@@ -32,8 +32,7 @@ Public Class PrepareTests
                    Main.nudQuestionNumber.Value = 10
                    Assert.Equal({4D, 3D, 3D}, {Main.nudBasic.Value, Main.nudMedium.Value, Main.nudHard.Value})
                    Main.nudHard.Value = 5
-                   Dim onLostFocus = GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                   onLostFocus.Invoke(Main.nudHard, {EventArgs.Empty})
+                   Leave(Main.nudHard)
                    Assert.Equal(12D, Main.nudQuestionNumber.Value)
                    Assert.Equal({4D, 3D, 5D}, {Main.nudBasic.Value, Main.nudMedium.Value, Main.nudHard.Value})
                End Sub)
@@ -83,7 +82,7 @@ Public Class PrepareTests
                    StartLoggedIn()
                    Main.nudQuestionNumber.Value = 6
                    Main.nudBasic.Value = 7
-                   GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main.nudBasic, {EventArgs.Empty})
+                   Leave(Main.nudBasic)
                    Main.cmbSelectTopic.SelectedItem = "Algebra"
                    Main.btnPrepareTest.PerformClick()
                    Assert.Equal({"You have only 6 unsolved Basic Problems left in the Database!"}, Messages)
@@ -113,7 +112,7 @@ Public Class PrepareTests
                    Assert.Equal({50, 62}, {frmSAT_Assistant.Array_Problem_ID(1), frmSAT_Assistant.Array_Problem_ID(2)}.OrderBy(Function(p) p))
 
                    Main.nudBasic.Value = 3
-                   GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main.nudBasic, {EventArgs.Empty})
+                   Leave(Main.nudBasic)
                    Main.btnPrepareTest.PerformClick()
                    Assert.Equal({"You have only 2 unsolved Basic Problems left in the Database!"}, Messages)
 

@@ -111,6 +111,13 @@ Module UI
         Main.btnPrepareTest.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Moves the focus out of the box, as a user does after changing it.
+    ''' </summary>
+    Public Sub Leave(ByVal box As Control)
+        GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
     Public Sub Exec(ByVal sql As String)
         Using conn As New MySqlConnection(frmSAT_Assistant.SQL_CONNECTION_STRING)
             conn.Open()
