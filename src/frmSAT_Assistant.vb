@@ -1247,8 +1247,9 @@ ActiveProblemAbove:
                                 End If
 
 
-                                ' ProblemTime is topped up and StartProblem moved to the same instant on each pass, so
-                                ' ProblemTime always holds the running total for this problem.
+                                ' ProblemTime is topped up and StartProblem moved to the same instant
+                                ' on each pass, so ProblemTime always holds the running total for this
+                                ' problem.
                                 Dim PassTime As Double = DateAndTime.Timer
                                 ProblemTime(y) = ProblemTime(y) + PassTime - StartProblem
                                 ModGlobal.StartProblem = PassTime
