@@ -3,7 +3,8 @@
 # - the MySQL database server: the local MariaDB, with the database and user that src/App.config
 #   names, loaded with src/SATAssist_DB.sql and stubs/seed.sql when the database is new;
 # - the image web server: nginx on 127.0.0.1:8089 (stubs/nginx.conf), serving stubs/blank.gif at
-#   every picture path of every problem in the database.
+#   every picture path of every problem in the database, from a copy in its run folder, so that
+#   nginx's unprivileged worker need not enter the checkout.
 # Run the program with http_proxy=http://127.0.0.1:8089 so that its image URLs reach nginx.
 set -eu
 here=$(cd "$(dirname "$0")" && pwd)
@@ -24,12 +25,13 @@ mysql -e "CREATE USER IF NOT EXISTS 'satassist'@'127.0.0.1' IDENTIFIED BY 'satas
           GRANT ALL ON SATAssist_DB.* TO 'satassist'@'127.0.0.1'"
 
 rm -rf "$run/images"
+cp "$here/blank.gif" "$run/blank.gif"
 mysql -N SATAssist_DB -e "SELECT Test_Type, Topic_ID, Problem_ID FROM Problems" |
 while read -r type topic id; do
   dir="$run/images/Problems_$type/$topic"
   mkdir -p "$dir/Answers"
-  ln -sf "$here/blank.gif" "$dir/$id.gif"
-  for letter in A B C D E; do ln -sf "$here/blank.gif" "$dir/Answers/$id$letter.gif"; done
+  ln -sf "$run/blank.gif" "$dir/$id.gif"
+  for letter in A B C D E; do ln -sf "$run/blank.gif" "$dir/Answers/$id$letter.gif"; done
 done
 
 if [ -f "$run/nginx.pid" ] && kill -0 "$(cat "$run/nginx.pid")" 2>/dev/null; then
