@@ -103,7 +103,8 @@ Module UI
     End Sub
 
     ''' <summary>
-    ''' Sets the test to six problems, two of each level, on the given topic or test, and prepares it.
+    ''' Sets the number of problems (six unless given), which the form splits by level, and prepares
+    ''' a test on the given topic or test.
     ''' </summary>
     Public Sub Prepare(ByVal topic As String, Optional ByVal total As Integer = 6)
         Main.nudQuestionNumber.Value = total
