@@ -13,10 +13,9 @@ Public Class PrepareTests
     Private Shared Sub AssertPanelsFromDatabase(ByVal count As Integer)
         Assert.Equal(count, Main.pnlTestPanel.Controls.Count)
         Assert.Equal(count, ModGlobal.NumberOfProblems)
+        Dim problems = Rows("SELECT Problem_ID, Topic_ID, Correct_Answer, Level_Problem FROM Problems")
         For i As Integer = 1 To count
-            Dim id = frmSAT_Assistant.Array_Problem_ID(i)
-            Assert.Equal(Rows("SELECT Topic_ID, Correct_Answer, Level_Problem FROM Problems WHERE Problem_ID = " & id)(0),
-                         frmSAT_Assistant.Array_TopicID(i) & " " & frmSAT_Assistant.Correct_Answer(i) & " " & ModGlobal.LevelProblem(i))
+            Assert.Contains(frmSAT_Assistant.Array_Problem_ID(i) & " " & frmSAT_Assistant.Array_TopicID(i) & " " & frmSAT_Assistant.Correct_Answer(i) & " " & ModGlobal.LevelProblem(i), problems)
             Assert.Equal(ModGlobal.Topic(frmSAT_Assistant.Array_TopicID(i)), ModGlobal.TopicProblem(i))
             Assert.Equal(400, frmSAT_Assistant.PictureBox(i).Image.Width)
             Assert.NotNull(frmSAT_Assistant.PictureBoxAnswers(i, 4).Image)
