@@ -85,8 +85,8 @@ Public Class ReviewTests
                    Main.btnReport.PerformClick()
                    Assert.True(Report.Visible)
                    Dim day = New Date(2026, 12, 2).ToString("d")
-                   Dim reported = DirectCast(Report.dgvTimeSpent.DataSource, List(Of BusinessObjects)).Select(
-                       Function(r) String.Join("|", r.TimeSpent, r.ProblemLevel, r.ProblemTopic, r.StatusAnswer, r.StudentName, r.TestDate, r.NumberSolvedProblems, r.NumberProblems, r.ResultPercent)).OrderBy(Function(s) s)
+                   ' Without the problem number, as the review's order of problems is not fixed.
+                   Dim reported = ReportRows().Select(Function(row) row.Substring(row.IndexOf("|"c) + 1)).OrderBy(Function(s) s)
                    Dim percent = CStr(200 / 3)
                    Assert.Equal({"40|Medium|Algebra|Pass|alice|" & day & "|2|3|" & percent,
                                  "50|Medium|Geometry|Fail|alice|" & day & "|2|3|" & percent,

@@ -17,11 +17,6 @@ Public Class TakeTestTests
         Main.pnlTestPanel.AutoScrollPosition = New Point(0, frmSAT_Assistant.PanelLocation(problem) - 40)
     End Sub
 
-    Private Shared Function ReportRows() As List(Of String)
-        Return DirectCast(Report.dgvTimeSpent.DataSource, List(Of BusinessObjects)).Select(
-            Function(r) String.Join("|", r.ProblemNumber, r.TimeSpent, r.ProblemLevel, r.ProblemTopic, r.StatusAnswer, r.StudentName, r.TestDate, r.NumberSolvedProblems, r.NumberProblems, r.ResultPercent)).ToList()
-    End Function
-
     ''' <summary>
     ''' Problem 1 answered right for about 2 seconds, problem 2 wrong for about 2, the rest skipped,
     ''' then Stop: both answered problems are saved with their times, the skipped ones are not.

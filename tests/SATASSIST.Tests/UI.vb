@@ -83,6 +83,14 @@ Module UI
         timer.Start()
     End Sub
 
+    ''' <summary>
+    ''' The time report's rows, each as its fields joined by "|", the problem number first.
+    ''' </summary>
+    Public Function ReportRows() As List(Of String)
+        Return DirectCast(Report.dgvTimeSpent.DataSource, List(Of BusinessObjects)).Select(
+            Function(r) String.Join("|", r.ProblemNumber, r.TimeSpent, r.ProblemLevel, r.ProblemTopic, r.StatusAnswer, r.StudentName, r.TestDate, r.NumberSolvedProblems, r.NumberProblems, r.ResultPercent)).ToList()
+    End Function
+
     Public Sub AnswerLogin(ByVal name As String, ByVal password As String)
         WhenShown(Function(f) TypeOf f Is frmStudentLogin,
                   Sub(f)
