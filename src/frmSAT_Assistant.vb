@@ -32,7 +32,7 @@ Public Class frmSAT_Assistant
     ''' </summary>
     Public Shared PanelLocation(0 To 100) As Integer
     ''' <summary>
-    ''' Set by the Basic, Medium and Hard boxes before they write the total, so
+    ''' Set by the Basic, Medium and Hard boxes while they write the total, so
     ''' nudQuestionNumber_ValueChanged does not overwrite the split the user just entered.
     ''' </summary>
     Public Shared DontChangeBMH_Number As Boolean = False
@@ -661,10 +661,16 @@ Public Class frmSAT_Assistant
                 If ConnectionString = SQL_CONNECTION_STRING Then
                     MsgBox("Error Accessing the Database")
                     downloadOnce = False
+                    If conn IsNot Nothing Then conn.Dispose()
+                    frmStatusMessage.Close()
+                    Exit Sub
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
                 downloadOnce = False
+                If conn IsNot Nothing Then conn.Dispose()
+                frmStatusMessage.Close()
+                Exit Sub
             End Try
         Loop
 
@@ -890,10 +896,16 @@ Public Class frmSAT_Assistant
                 If ConnectionString = SQL_CONNECTION_STRING Then
                     MsgBox("Error Accessing the Database")
                     downloadQuestions = False
+                    If conn IsNot Nothing Then conn.Dispose()
+                    frmStatusMessage.Close()
+                    Exit Sub
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
                 downloadQuestions = False
+                If conn IsNot Nothing Then conn.Dispose()
+                frmStatusMessage.Close()
+                Exit Sub
             End Try
         Loop
 
@@ -1439,8 +1451,8 @@ TestTime_isUP:
         TestGraded = True
 
 
-        ' TestGraded is cleared only after the session list has been reloaded, so any exception
-        ' repeats the whole pass, starting again from the MAX query.
+        ' TestGraded is cleared once the session list has been reloaded, or once an error has
+        ' been shown, so the pass runs once.
         Do While TestGraded = True
 
             Dim frmStatusMessage As New frmStatus
@@ -1559,6 +1571,7 @@ TestTime_isUP:
                     frmStatusMessage.prbStatus.Value = i
 
                 Next i
+                conn.Close()
                 conn = New MySqlConnection(ConnectionString)
                 conn.Open()
 
@@ -1602,15 +1615,19 @@ TestTime_isUP:
                     frmStatusMessage.Close()
                     MsgBox("Unable to connect to server")
                     frmStatusMessage.Close()
+                    TestGraded = False
+                    If conn IsNot Nothing Then conn.Dispose()
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
+                TestGraded = False
+                If conn IsNot Nothing Then conn.Dispose()
             End Try
             frmStatusMessage.Close()
 
         Loop
 
-        ' The time report opens after the loop, whether or not the save loop had to retry.
+        ' The time report opens after the loop, whether or not the save succeeded.
         frmTimeSpent.Show()
 
         frmTimeSpent.TopMost = True
@@ -1632,9 +1649,8 @@ TestTime_isUP:
 
         End If
 
-        ' ValueChanged fires only when the value actually changes. If the level sum equals the
-        ' current total, the flag stays set and the next direct change to the total keeps the
-        ' existing split.
+        ' ValueChanged fires only when the value actually changes, so the level boxes also clear
+        ' the flag themselves after writing the total.
         DontChangeBMH_Number = False
 
     End Sub
@@ -1645,6 +1661,7 @@ TestTime_isUP:
         ' The total always follows the sum of the three level counts, which the randomizers rely
         ' on when they read exactly that many rows.
         nudQuestionNumber.Value = nudBasic.Value + nudHard.Value + nudMedium.Value
+        DontChangeBMH_Number = False
         ModGlobal.NumberBasic = nudBasic.Value
 
     End Sub
@@ -1653,6 +1670,7 @@ TestTime_isUP:
         DontChangeBMH_Number = True
 
         nudQuestionNumber.Value = nudBasic.Value + nudHard.Value + nudMedium.Value
+        DontChangeBMH_Number = False
         ModGlobal.NumberMedium = nudMedium.Value
 
     End Sub
@@ -1661,6 +1679,7 @@ TestTime_isUP:
         DontChangeBMH_Number = True
 
         nudQuestionNumber.Value = nudBasic.Value + nudHard.Value + nudMedium.Value
+        DontChangeBMH_Number = False
         ModGlobal.NumberHard = nudHard.Value
 
     End Sub
@@ -1673,6 +1692,7 @@ TestTime_isUP:
         DontChangeBMH_Number = True
 
         nudQuestionNumber.Value = nudBasic.Value + nudHard.Value + nudMedium.Value
+        DontChangeBMH_Number = False
         ModGlobal.NumberBasic = nudBasic.Value
 
     End Sub
@@ -1681,6 +1701,7 @@ TestTime_isUP:
         DontChangeBMH_Number = True
 
         nudQuestionNumber.Value = nudBasic.Value + nudHard.Value + nudMedium.Value
+        DontChangeBMH_Number = False
         ModGlobal.NumberMedium = nudMedium.Value
 
     End Sub
@@ -1689,6 +1710,7 @@ TestTime_isUP:
         DontChangeBMH_Number = True
 
         nudQuestionNumber.Value = nudBasic.Value + nudHard.Value + nudMedium.Value
+        DontChangeBMH_Number = False
         ModGlobal.NumberHard = nudHard.Value
 
     End Sub
@@ -1837,11 +1859,19 @@ TestTime_isUP:
 
                 End If
 
-            Catch sqle As System.Data.SqlClient.SqlException
+            Catch sqle As MySqlException
                 MsgBox(sqle.Message, MsgBoxStyle.Critical, "Unable to connect to server")
+                If conn IsNot Nothing Then conn.Dispose()
+                frmStatusMessage.Close()
+                RetrieveFailedProblems = False
+                Exit Sub
 
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "General Error")
+                If conn IsNot Nothing Then conn.Dispose()
+                frmStatusMessage.Close()
+                RetrieveFailedProblems = False
+                Exit Sub
 
             End Try
         Loop
@@ -1861,25 +1891,25 @@ TestTime_isUP:
                 y = y + pnlSolveProblemPanel(x - 1).Height + 20
             End If
 
-            ' Panel height and option spacing are chosen by the form's exact outer height. Any
-            ' height not listed keeps the values from the previous problem, which are 0 for the
-            ' first.
+            ' Panel height and option spacing are chosen by the form's outer height. Each listed
+            ' height starts a band that runs up to the next one, and any smaller height takes the
+            ' smallest layout.
             If Me.Size.Height > 1002 Then
                 BottomPositionAnswers = 800
                 upPosition = 10
             ElseIf Me.Size.Height = 1002 Then
                 BottomPositionAnswers = 800
                 upPosition = 10
-            ElseIf Me.Size.Height = 938 Then
+            ElseIf Me.Size.Height >= 938 Then
                 BottomPositionAnswers = 740
                 upPosition = 5
-            ElseIf Me.Size.Height = 842 Then
+            ElseIf Me.Size.Height >= 842 Then
                 BottomPositionAnswers = 640
                 upPosition = 0
-            ElseIf Me.Size.Height = 746 Then
+            ElseIf Me.Size.Height >= 746 Then
                 BottomPositionAnswers = 550
                 upPosition = 0
-            ElseIf Me.Size.Height = 578 Then
+            Else
                 BottomPositionAnswers = 450
                 upPosition = 0
             End If
@@ -2162,7 +2192,7 @@ TestTime_isUP:
         If SuccessLogin = True Then Exit Sub
 
         If frmStudentLogin.ShowDialog(Me) = DialogResult.OK Then
-            frmStudentLogin.Show()
+            frmStudentLogin.Dispose()
         End If
 
         frmStudentLogin.TopMost = True

@@ -99,7 +99,7 @@ Public Class frmStudentLogin
         frmSAT_Assistant.btnPrepareTest.Enabled = True
         frmSAT_Assistant.cmbTestSessions.Enabled = True
 
-        Me.Close()
+        Me.DialogResult = DialogResult.OK
 
     End Sub
 

@@ -34,6 +34,11 @@ Public Class PrepareTests
                    Leave(Main.nudHard)
                    Assert.Equal(12D, Main.nudQuestionNumber.Value)
                    Assert.Equal({4D, 3D, 5D}, {Main.nudBasic.Value, Main.nudMedium.Value, Main.nudHard.Value})
+
+                   ' Tabbing through a level box without changing it leaves the next total to resplit.
+                   Leave(Main.nudBasic)
+                   Main.nudQuestionNumber.Value = 9
+                   Assert.Equal({3D, 3D, 3D}, {Main.nudBasic.Value, Main.nudMedium.Value, Main.nudHard.Value})
                End Sub)
     End Sub
 
@@ -97,6 +102,24 @@ Public Class PrepareTests
                    Assert.Equal(0, Main.pnlTestPanel.Controls.Count)
                    Assert.False(Main.btnStartTest.Enabled)
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseErrorWarnsAndBuildsNothing()
+        Try
+            UI.Run(Sub()
+                       StartLoggedIn()
+                       Exec("RENAME TABLE Problems TO Problems_Off")
+                       Prepare("Regular Math Test")
+                       Main.RandomizeByProblemToolStripMenuItem.PerformClick()
+                       Prepare("Regular Math Test")
+                       Assert.Equal({"Error Accessing the Database", "Error Accessing the Database"}, Messages)
+                       Assert.Equal(0, Main.pnlTestPanel.Controls.Count)
+                       Assert.False(Main.btnStartTest.Enabled)
+                   End Sub)
+        Finally
+            Exec("RENAME TABLE IF EXISTS Problems_Off TO Problems")
+        End Try
     End Sub
 
     <Fact>

@@ -22,10 +22,14 @@ Public Class ReviewTests
         UI.Run(Sub()
                    SeedSessions()
                    StartLoggedIn()
+                   ' A window height that is not one of the layout's listed heights.
+                   Main.WindowState = FormWindowState.Normal
+                   Main.Height = 700
                    Main.btnAllProblems.PerformClick()
                    Assert.Equal({"5 40 Pass", "6 50 Fail", "9 60 Pass"}, Reviewed())
                    Assert.Equal(3, Main.pnlTestPanel.Controls.Count)
                    For i As Integer = 1 To 3
+                       Assert.Equal(450, frmSAT_Assistant.pnlSolveProblemPanel(i).Height)
                        Assert.Equal(400, frmSAT_Assistant.PictureBox(i).Image.Width)
                        Assert.NotNull(frmSAT_Assistant.PictureBoxAnswers(i, 0).Image)
                        Assert.False(frmSAT_Assistant.MultChoiceRadioButton(i, 0).Enabled)
@@ -54,6 +58,28 @@ Public Class ReviewTests
                    Assert.Equal({"There are no failed problems for this Session."}, Messages)
                    Assert.Equal(0, Main.pnlTestPanel.Controls.Count)
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseErrorIsShownOnceAndBuildsNothing()
+        Try
+            UI.Run(Sub()
+                       SeedSessions()
+                       StartLoggedIn()
+                       Exec("RENAME TABLE Session_Problems TO Session_Problems_Off")
+                       Main.btnFailProblems.PerformClick()
+                       Assert.Single(Messages)
+                       Assert.Equal(0, Main.pnlTestPanel.Controls.Count)
+                       Assert.False(Main.btnReport.Enabled)
+
+                       ' The failed-only choice does not outlive the error.
+                       Exec("RENAME TABLE Session_Problems_Off TO Session_Problems")
+                       Main.btnAllProblems.PerformClick()
+                       Assert.Equal(3, ModGlobal.NumberOfProblems)
+                   End Sub)
+        Finally
+            Exec("RENAME TABLE IF EXISTS Session_Problems_Off TO Session_Problems")
+        End Try
     End Sub
 
     <Fact>

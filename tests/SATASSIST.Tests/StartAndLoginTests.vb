@@ -22,6 +22,7 @@ Public Class StartAndLoginTests
                    AnswerLogin("alice", "alice123")
                    Main.LoginStripMenuItem.PerformClick()
                    Assert.True(Main.btnPrepareTest.Enabled)
+                   Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) TypeOf f Is frmStudentLogin AndAlso f.Visible)
                End Sub)
     End Sub
 

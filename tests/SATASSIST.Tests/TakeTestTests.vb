@@ -69,6 +69,27 @@ Public Class TakeTestTests
     End Sub
 
     ''' <summary>
+    ''' A save that the database refuses is reported once, and the report still opens.
+    ''' </summary>
+    <Fact>
+    Public Sub SaveErrorIsShownOnce()
+        Try
+            UI.Run(Sub()
+                       StartLoggedIn()
+                       Prepare("Algebra")
+                       Exec("RENAME TABLE Session_Problems TO Session_Problems_Off")
+                       Later(300, Sub() Pick(1, frmSAT_Assistant.Correct_Answer(1)))
+                       Later(1000, Sub() Main.btnStartTest.PerformClick())
+                       Main.btnStartTest.PerformClick()
+                       Assert.Equal({"Unable to connect to server"}, Messages)
+                       Assert.True(Report.Visible)
+                   End Sub)
+        Finally
+            Exec("RENAME TABLE IF EXISTS Session_Problems_Off TO Session_Problems")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A one-minute test with the beeper on: the Basic problem passes its first two beep stages, and
     ''' when the time is up the answered problem is graded and saved.
     ''' </summary>

@@ -48,8 +48,10 @@ Module UI
                                 Next
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
         t.Start()
-        t.Join()
+        ' A step that never returns, such as a loop of error boxes, fails the test instead of hanging the run.
+        If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The test's steps did not finish.")
         If failure IsNot Nothing Then Throw New Exception(failure.ToString)
     End Sub
 
