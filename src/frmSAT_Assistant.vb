@@ -249,7 +249,7 @@ Public Class frmSAT_Assistant
             ' under Answers/ with suffixes A to E, so the folder layout must match Test_Type
             ' values in the database.
             myStreamBitMapPicture = New IO.MemoryStream(myWebClient.DownloadData("http://images.example/Problems_" & TestType & "/" & Array_TopicID(h) & "/" & Array_Problem_ID(h) & ".gif"))
-            PictureBox(h).Image = Drawing.Image.FromStream(myStreamBitMapPicture)
+            PictureBox(h).Image = New Bitmap(Drawing.Image.FromStream(myStreamBitMapPicture))
 
             ' Each answer image is loaded once into a throwaway PictureBox only to measure its
             ' height. The same stream is read again below for the visible answer box.
@@ -313,7 +313,7 @@ Public Class frmSAT_Assistant
             PictureBoxAnswers(h, 0).Location = New System.Drawing.Point(250, BottomPositionQuestions)
             PictureBoxAnswers(h, 0).AutoSize = True
             pnlSolveProblemPanel(h).Controls.Add(PictureBoxAnswers(h, 0))
-            PictureBoxAnswers(h, 0).Image = Drawing.Image.FromStream(myStreamPictureA)
+            PictureBoxAnswers(h, 0).Image = New Bitmap(Drawing.Image.FromStream(myStreamPictureA))
             BottomPositionQuestions = BottomPositionQuestions + PictureBoxAnswers(h, 0).Height + upPosition
 
             MultChoiceRadioButton(h, 1) = New RadioButton
@@ -326,7 +326,7 @@ Public Class frmSAT_Assistant
             PictureBoxAnswers(h, 1).Location = New System.Drawing.Point(250, BottomPositionQuestions)
             PictureBoxAnswers(h, 1).AutoSize = True
             pnlSolveProblemPanel(h).Controls.Add(PictureBoxAnswers(h, 1))
-            PictureBoxAnswers(h, 1).Image = Drawing.Image.FromStream(myStreamPictureB)
+            PictureBoxAnswers(h, 1).Image = New Bitmap(Drawing.Image.FromStream(myStreamPictureB))
             BottomPositionQuestions = BottomPositionQuestions + PictureBoxAnswers(h, 1).Height + upPosition
 
             MultChoiceRadioButton(h, 2) = New RadioButton
@@ -339,7 +339,7 @@ Public Class frmSAT_Assistant
             PictureBoxAnswers(h, 2).Location = New System.Drawing.Point(250, BottomPositionQuestions)
             PictureBoxAnswers(h, 2).AutoSize = True
             pnlSolveProblemPanel(h).Controls.Add(PictureBoxAnswers(h, 2))
-            PictureBoxAnswers(h, 2).Image = Drawing.Image.FromStream(myStreamPictureC)
+            PictureBoxAnswers(h, 2).Image = New Bitmap(Drawing.Image.FromStream(myStreamPictureC))
             BottomPositionQuestions = BottomPositionQuestions + PictureBoxAnswers(h, 2).Height + upPosition
 
             MultChoiceRadioButton(h, 3) = New RadioButton
@@ -352,7 +352,7 @@ Public Class frmSAT_Assistant
             PictureBoxAnswers(h, 3).Location = New System.Drawing.Point(250, BottomPositionQuestions)
             PictureBoxAnswers(h, 3).AutoSize = True
             pnlSolveProblemPanel(h).Controls.Add(PictureBoxAnswers(h, 3))
-            PictureBoxAnswers(h, 3).Image = Drawing.Image.FromStream(myStreamPictureD)
+            PictureBoxAnswers(h, 3).Image = New Bitmap(Drawing.Image.FromStream(myStreamPictureD))
             BottomPositionQuestions = BottomPositionQuestions + PictureBoxAnswers(h, 3).Height + upPosition
 
             MultChoiceRadioButton(h, 4) = New RadioButton
@@ -365,7 +365,7 @@ Public Class frmSAT_Assistant
             PictureBoxAnswers(h, 4).Location = New System.Drawing.Point(250, BottomPositionQuestions)
             PictureBoxAnswers(h, 4).AutoSize = True
             pnlSolveProblemPanel(h).Controls.Add(PictureBoxAnswers(h, 4))
-            PictureBoxAnswers(h, 4).Image = Drawing.Image.FromStream(myStreamPictureE)
+            PictureBoxAnswers(h, 4).Image = New Bitmap(Drawing.Image.FromStream(myStreamPictureE))
 
             ' Reset the per-panel layout counters so the next problem starts from the top of its
             ' own panel.
