@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports System.IO
 Imports MySql.Data.MySqlClient
 Imports System.Net
@@ -50,10 +49,8 @@ Public Class frmSAT_Assistant
     Public Shared RetrieveFailedProblems As Boolean = False
     Friend Shared ReadOnly SQL_CONNECTION_STRING As String = System.Configuration.ConfigurationManager.ConnectionStrings("SATAssist_DB").ConnectionString
     Private ConnectionString As String = SQL_CONNECTION_STRING
-    Private Mode As String = "Update"
 
 
-    Public Event MouseWheel As MouseEventHandler 'Event declaration
     ''' <summary>
     ''' Clicking the test panel gives it focus, so the mouse wheel scrolls it. Scrolling moves the
     ''' problem panels, and their positions decide which problem is active during a test.
@@ -236,7 +233,6 @@ Public Class frmSAT_Assistant
             ProblemLabel(h).Width = 120
             ProblemLabel(h).Text = h & "."
 
-            ProblemLabel(h).Text.ToUpper()
             ProblemLabel(h).ForeColor = Color.Blue
             pnlSolveProblemPanel(h).Controls.Add(ProblemLabel(h))
 
@@ -412,19 +408,16 @@ Public Class frmSAT_Assistant
     Private Sub RandomizeByTopics()
 
         Dim db_da As MySqlDataAdapter = New MySqlDataAdapter
-        Dim downloadQuestions As Boolean
         Dim downloadOnce As Boolean
         Dim conn As MySqlConnection
         Dim DS_Problems As DataSet = New DataSet
         Dim frmStatusMessage As frmStatus
-        Dim NoTopic_Note As Boolean
         Dim NumberBasic As Integer
         Dim NumberMedium As Integer
         Dim NumberHard As Integer
         Dim NumberTotal As Integer
         Dim RepeatSolvedProblems As Boolean
         Dim BeeperPlay As Boolean
-        Dim selectQuery2 As String
         Dim TestType2 As String = cmbTestType.Text
 
         'Get Values From FORM
@@ -439,7 +432,6 @@ Public Class frmSAT_Assistant
         frmStatusMessage.Show("Downloading problems from server...")
         frmStatusMessage.prbStatus.Maximum = NumberTotal
 
-        Dim I_Basic As New LinkedList(Of Integer)
         ' Indexed by topic ID from 1 to numTopics and by level 0 Basic, 1 Medium, 2 Hard. Each
         ' list holds the problem slot numbers that still need a problem of that kind.
         Dim TopicProblems(ModGlobal.numTopics, 2) As LinkedList(Of Integer)
@@ -694,7 +686,6 @@ Public Class frmSAT_Assistant
     Private Sub RandomizeByProblems(ByVal allTopics As Boolean)
 
         Dim conn As MySqlConnection
-        Dim CorrectTopicID As Integer
         Dim downloadQuestions As Boolean
         Dim db_da As MySqlDataAdapter = New MySqlDataAdapter
         Dim DS_Problems As DataSet = New DataSet
@@ -926,41 +917,25 @@ Public Class frmSAT_Assistant
     ''' </summary>
     Private Sub btnStartTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartTest.Click
 
-        Dim TestTime As Integer
-        Dim IntervalTime As Integer
         Dim StartTime As Double
         Dim EndTime As Double
-        Dim ChoosenAnswer As Integer
         Dim Selected_Answer As Boolean
         Dim PlayQuestions As Boolean
         Dim SelectedAnswer As Integer
-        Dim SelectedAnswerTime As Integer
-        Dim Full_Pass As Boolean = False
         Dim logic As Integer
         Dim TestLength As String
         Dim Count_Unchecked_BlankAnswer As Boolean
-        Dim RemainingMin As Double
         Dim ColorFontRem As Color
         Dim ColorFontMin As Color
         Dim BasicProblemSecondsFirstBeep As Integer
         Dim BasicProblemSecondsSecondBeep As Integer
         Dim BasicProblemSecondsThirdBeep As Integer
-        Dim MediumProblemSecondsFirstBeep As Integer
-        Dim MediumProblemSecondsSecondBeep As Integer
-        Dim MediumProblemSecondsThirdBeep As Integer
-        Dim HardProblemSecondsFirstBeep As Integer
-        Dim HardProblemSecondsSecondBeep As Integer
-        Dim HardProblemSecondsThirdBeep As Integer
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
-        Dim m As Integer
         Dim n As Integer
-        Dim x As Integer
         Dim Num_Solved As Integer = 0
         Dim y As Integer
-        Dim a As Integer
-        Dim MySQL_SaveSession As New System.Data.SqlClient.SqlDataAdapter
         Dim MessageTime As String
         MessageTime = " "
         cmbTestType.Enabled = False
@@ -1443,10 +1418,8 @@ TestTime_isUP:
         Dim retrieveDB As DataSet = New DataSet
         Dim retrieveSession As DataSet = New DataSet
         Dim conn As MySqlConnection
-        Dim pass As String
         Dim cmd As MySqlCommand
         Dim saveSessionQuery As String
-        Dim passFailLabel As Boolean
         Dim session_id As Integer
         TestGraded = True
 
@@ -1723,7 +1696,6 @@ TestTime_isUP:
     Private Sub btnAllProblems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllProblems.Click
 
 
-        Dim selectQuery As String = ""
         Dim selectQuery1 As String = ""
         Dim da As MySqlDataAdapter = New MySqlDataAdapter
         Dim conn As MySqlConnection
@@ -1731,15 +1703,11 @@ TestTime_isUP:
         Dim dt As DataTable
         Dim dv As DataView
         Dim downloadPreviousTest As Boolean
-        Dim r As Integer
-        Dim c As Integer
         Dim h As Integer
-        Dim j As Integer
         Dim y As Integer
 
 
         Dim myWebClient As New WebClient
-        Dim NoTopic_Note As Boolean
         Dim myStreamBitMapPicture As Stream = Nothing
         Dim myStreamPictureA As Stream = Nothing
         Dim myStreamPictureB As Stream = Nothing
@@ -1749,7 +1717,6 @@ TestTime_isUP:
         Dim AnswerSeparation As Integer
         Dim frmStatusMessage As frmStatus
         Dim BottomPositionAnswers As Integer
-        Dim Option_Diff_Values As String
         Dim FreePixels As Integer
         Dim upPosition As Integer
 
@@ -1877,9 +1844,6 @@ TestTime_isUP:
         Loop
 
         h = 0
-        j = 0
-        Option_Diff_Values = 0
-        c = 0
         y = 0
         frmStatusMessage.prbStatus.Maximum = ModGlobal.NumberOfProblems
 
@@ -1925,7 +1889,6 @@ TestTime_isUP:
             ProblemLabel(x).Location = New System.Drawing.Point(20, h)
             ProblemLabel(x).Width = 120
             ProblemLabel(x).Text = x & "."
-            ProblemLabel(x).Text.ToUpper()
 
             ProblemLabel(x).BackColor = pnlTestPanel.BackColor
             ProblemLabel(x).ForeColor = Color.Blue
