@@ -547,7 +547,7 @@ Public Class frmSAT_Assistant
                             ' number, because slots were appended in order above.
                             For Each item In TopicProblems(topicCount, 0)
                                 Array_Problem_ID(item) = CInt(DS_Problems_type.Tables(0).DefaultView(i)(0).ToString.Trim)
-                                Correct_Answer(item) = CStr(DS_Problems_type.Tables(0).DefaultView(i)(1).ToString.Trim)
+                                Correct_Answer(item) = DS_Problems_type.Tables(0).DefaultView(i)(1).ToString.Trim
                                 i = i + 1
                             Next item
                         End If
@@ -583,7 +583,7 @@ Public Class frmSAT_Assistant
                             Dim i As Integer = 0
                             For Each item In TopicProblems(topicCount, 1)
                                 Array_Problem_ID(item) = CInt(DS_Problems_type.Tables(0).DefaultView(i)(0).ToString.Trim)
-                                Correct_Answer(item) = CStr(DS_Problems_type.Tables(0).DefaultView(i)(1).ToString.Trim)
+                                Correct_Answer(item) = DS_Problems_type.Tables(0).DefaultView(i)(1).ToString.Trim
                                 i = i + 1
                             Next item
                         End If
@@ -622,7 +622,7 @@ Public Class frmSAT_Assistant
                             Dim i As Integer = 0
                             For Each item In TopicProblems(topicCount, 2)
                                 Array_Problem_ID(item) = CInt(DS_Problems_type.Tables(0).DefaultView(i)(0).ToString.Trim)
-                                Correct_Answer(item) = CStr(DS_Problems_type.Tables(0).DefaultView(i)(1).ToString.Trim)
+                                Correct_Answer(item) = DS_Problems_type.Tables(0).DefaultView(i)(1).ToString.Trim
                                 i = i + 1
                             Next item
                         End If
@@ -855,8 +855,8 @@ Public Class frmSAT_Assistant
                             For i As Integer = 1 To NumberTotal
                                 Array_Problem_ID(i) = CInt(DS_Problems.Tables(0).DefaultView(i - 1)(0).ToString.Trim)
                                 Array_TopicID(i) = CInt(DS_Problems.Tables(0).DefaultView(i - 1)(1).ToString.Trim)
-                                Correct_Answer(i) = CStr(DS_Problems.Tables(0).DefaultView(i - 1)(2).ToString.Trim)
-                                ModGlobal.LevelProblem(i) = CStr(DS_Problems.Tables(0).DefaultView(i - 1)(3).ToString.Trim)
+                                Correct_Answer(i) = DS_Problems.Tables(0).DefaultView(i - 1)(2).ToString.Trim
+                                ModGlobal.LevelProblem(i) = DS_Problems.Tables(0).DefaultView(i - 1)(3).ToString.Trim
                                 ModGlobal.TopicProblem(i) = ModGlobal.Topic(Array_TopicID(i))
                             Next
                         End If
@@ -1794,11 +1794,11 @@ TestTime_isUP:
                     For problemCount As Integer = 1 To dv.Count
                         Array_Problem_ID(problemCount) = CInt(dv(problemCount - 1)(0).ToString.Trim)
                         Array_TopicID(problemCount) = CInt(dv(problemCount - 1)(1).ToString.Trim)
-                        ModGlobal.LevelProblem(problemCount) = CStr(dv(problemCount - 1)(2).ToString)
-                        Correct_Answer(problemCount) = CStr(dv(problemCount - 1)(3).ToString)
+                        ModGlobal.LevelProblem(problemCount) = dv(problemCount - 1)(2).ToString
+                        Correct_Answer(problemCount) = dv(problemCount - 1)(3).ToString
                         ModGlobal.TopicProblem(problemCount) = ModGlobal.Topic(Array_TopicID(problemCount))
                         ModGlobal.ProblemTime(problemCount) = CInt(dv(problemCount - 1)(6).ToString.Trim)
-                        ModGlobal.AnswerStatus(problemCount) = CStr(dv(problemCount - 1)(7).ToString)
+                        ModGlobal.AnswerStatus(problemCount) = dv(problemCount - 1)(7).ToString
 
                         ' countSolvedProblems here counts stored Pass rows, so with the
                         ' failed-only filter it stays 0.
