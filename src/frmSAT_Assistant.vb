@@ -418,7 +418,7 @@ Public Class frmSAT_Assistant
         Dim NumberTotal As Integer
         Dim RepeatSolvedProblems As Boolean
         Dim BeeperPlay As Boolean
-        Dim TestType2 As String = cmbTestType.Text
+        Dim SelectedTestType As String = cmbTestType.Text
 
         'Get Values From FORM
         NumberTotal = Convert.ToUInt16(nudQuestionNumber.Value)
@@ -525,7 +525,7 @@ Public Class frmSAT_Assistant
 
                         selectQuery1 = selectQuery1 & " ORDER by rand() LIMIT " & TopicProblems(topicCount, 0).Count
                         db_da_type = New MySqlDataAdapter(selectQuery1, conn)
-                        db_da_type.SelectCommand.Parameters.AddWithValue("@TestType", TestType2)
+                        db_da_type.SelectCommand.Parameters.AddWithValue("@TestType", SelectedTestType)
                         db_da_type.SelectCommand.Parameters.AddWithValue("@StudentID", ModGlobal.ActiveStudentID)
                         db_da_type.Fill(DS_Problems_type)
 
@@ -565,7 +565,7 @@ Public Class frmSAT_Assistant
                         End If
                         selectQuery1 = selectQuery1 & " ORDER by rand() LIMIT " & TopicProblems(topicCount, 1).Count
                         db_da_type = New MySqlDataAdapter(selectQuery1, conn)
-                        db_da_type.SelectCommand.Parameters.AddWithValue("@TestType", TestType2)
+                        db_da_type.SelectCommand.Parameters.AddWithValue("@TestType", SelectedTestType)
                         db_da_type.SelectCommand.Parameters.AddWithValue("@StudentID", ModGlobal.ActiveStudentID)
                         db_da_type.Fill(DS_Problems_type)
 
@@ -604,7 +604,7 @@ Public Class frmSAT_Assistant
                         selectQuery1 = selectQuery1 & " ORDER by rand() LIMIT " & TopicProblems(topicCount, 2).Count
 
                         db_da_type = New MySqlDataAdapter(selectQuery1, conn)
-                        db_da_type.SelectCommand.Parameters.AddWithValue("@TestType", TestType2)
+                        db_da_type.SelectCommand.Parameters.AddWithValue("@TestType", SelectedTestType)
                         db_da_type.SelectCommand.Parameters.AddWithValue("@StudentID", ModGlobal.ActiveStudentID)
                         db_da_type.Fill(DS_Problems_type)
 
@@ -668,7 +668,7 @@ Public Class frmSAT_Assistant
 
         ' GenerateTest advances this same status form's progress bar, whose Maximum was set to
         ' NumberTotal above.
-        GenerateTest(NumberTotal, TestType2, frmStatusMessage)
+        GenerateTest(NumberTotal, SelectedTestType, frmStatusMessage)
 
         frmStatusMessage.Close()
 
@@ -701,7 +701,7 @@ Public Class frmSAT_Assistant
         Dim NumberTotal As Integer
         Dim RepeatSolvedProblems As Boolean
         Dim BeeperPlay As Boolean
-        Dim TestType2 As String = cmbTestType.Text
+        Dim SelectedTestType As String = cmbTestType.Text
 
 
         'Get Values From FORM
@@ -752,7 +752,7 @@ Public Class frmSAT_Assistant
                 SelectQuery1 = SelectQuery1 & " ORDER by rand() LIMIT " & NumberBasic
 
                 db_da = New MySqlDataAdapter(SelectQuery1, conn)
-                db_da.SelectCommand.Parameters.AddWithValue("@TestType", TestType2)
+                db_da.SelectCommand.Parameters.AddWithValue("@TestType", SelectedTestType)
                 ' @StudentID is only added when the skip-solved clause that uses it is present.
                 If RepeatSolvedProblems = True Then
                     db_da.SelectCommand.Parameters.AddWithValue("@StudentID", ModGlobal.ActiveStudentID)
@@ -790,7 +790,7 @@ Public Class frmSAT_Assistant
                     SelectQuery1 = SelectQuery1 & " ORDER by rand() LIMIT " & NumberMedium
 
                     db_da = New MySqlDataAdapter(SelectQuery1, conn)
-                    db_da.SelectCommand.Parameters.AddWithValue("@TestType", TestType2)
+                    db_da.SelectCommand.Parameters.AddWithValue("@TestType", SelectedTestType)
                     If RepeatSolvedProblems = True Then
                         db_da.SelectCommand.Parameters.AddWithValue("@StudentID", ModGlobal.ActiveStudentID)
                     End If
@@ -827,7 +827,7 @@ Public Class frmSAT_Assistant
                         SelectQuery1 = SelectQuery1 & " ORDER by rand() LIMIT " & NumberHard
 
                         db_da = New MySqlDataAdapter(SelectQuery1, conn)
-                        db_da.SelectCommand.Parameters.AddWithValue("@TestType", TestType2)
+                        db_da.SelectCommand.Parameters.AddWithValue("@TestType", SelectedTestType)
                         If RepeatSolvedProblems = True Then
                             db_da.SelectCommand.Parameters.AddWithValue("@StudentID", ModGlobal.ActiveStudentID)
                         End If
@@ -900,7 +900,7 @@ Public Class frmSAT_Assistant
             End Try
         Loop
 
-        GenerateTest(NumberTotal, TestType2, frmStatusMessage)
+        GenerateTest(NumberTotal, SelectedTestType, frmStatusMessage)
 
         frmStatusMessage.Close()
 
@@ -927,9 +927,9 @@ Public Class frmSAT_Assistant
         Dim Count_Unchecked_BlankAnswer As Boolean
         Dim ColorFontRem As Color
         Dim ColorFontMin As Color
-        Dim BasicProblemSecondsFirstBeep As Integer
-        Dim BasicProblemSecondsSecondBeep As Integer
-        Dim BasicProblemSecondsThirdBeep As Integer
+        Dim ProblemSecondsFirstBeep As Integer
+        Dim ProblemSecondsSecondBeep As Integer
+        Dim ProblemSecondsThirdBeep As Integer
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
@@ -1211,26 +1211,26 @@ ActiveProblemAbove:
 
                             If cbxBeeper.Checked = True Then
 
-                                Dim BasicLevel As String = ModGlobal.LevelProblem(ModGlobal.ActiveFrameNumber)
+                                Dim ProblemLevel As String = ModGlobal.LevelProblem(ModGlobal.ActiveFrameNumber)
 
                                 ' Beep thresholds are cumulative seconds on the problem: Basic 10,
                                 ' 30 and 60; Medium 30, 60 and 90; Hard 60, 90 and 120. Any other
                                 ' level keeps the thresholds from an earlier pass, zero on the
                                 ' first.
-                                If BasicLevel = "Basic" Then
-                                    BasicProblemSecondsFirstBeep = 10
-                                    BasicProblemSecondsSecondBeep = 30
-                                    BasicProblemSecondsThirdBeep = 60
+                                If ProblemLevel = "Basic" Then
+                                    ProblemSecondsFirstBeep = 10
+                                    ProblemSecondsSecondBeep = 30
+                                    ProblemSecondsThirdBeep = 60
 
-                                ElseIf BasicLevel = "Medium" Then
-                                    BasicProblemSecondsFirstBeep = 30
-                                    BasicProblemSecondsSecondBeep = 60
-                                    BasicProblemSecondsThirdBeep = 90
+                                ElseIf ProblemLevel = "Medium" Then
+                                    ProblemSecondsFirstBeep = 30
+                                    ProblemSecondsSecondBeep = 60
+                                    ProblemSecondsThirdBeep = 90
 
-                                ElseIf BasicLevel = "Hard" Then
-                                    BasicProblemSecondsFirstBeep = 60
-                                    BasicProblemSecondsSecondBeep = 90
-                                    BasicProblemSecondsThirdBeep = 120
+                                ElseIf ProblemLevel = "Hard" Then
+                                    ProblemSecondsFirstBeep = 60
+                                    ProblemSecondsSecondBeep = 90
+                                    ProblemSecondsThirdBeep = 120
                                 End If
 
 
@@ -1244,7 +1244,7 @@ ActiveProblemAbove:
                                 ' Only one stage can fire per pass, and a later stage only fires
                                 ' after the earlier stage's flag is set. Stage one beeps 3 times,
                                 ' stage two 6, and stage three 9.
-                                If (ProblemTime(y) >= BasicProblemSecondsFirstBeep) And (Problem_Beep_level(y, 0) = False) Then
+                                If (ProblemTime(y) >= ProblemSecondsFirstBeep) And (Problem_Beep_level(y, 0) = False) Then
 
                                     For k = 1 To 3
                                         Beep()
@@ -1253,7 +1253,7 @@ ActiveProblemAbove:
                                     Problem_Beep_level(y, 0) = True
 
 
-                                ElseIf (ProblemTime(y) >= BasicProblemSecondsSecondBeep) And (Problem_Beep_level(y, 1) = False) Then
+                                ElseIf (ProblemTime(y) >= ProblemSecondsSecondBeep) And (Problem_Beep_level(y, 1) = False) Then
 
                                     For k = 1 To 3
                                         Beep()
@@ -1269,7 +1269,7 @@ ActiveProblemAbove:
 
                                     Problem_Beep_level(y, 1) = True
 
-                                ElseIf (ProblemTime(y) >= BasicProblemSecondsThirdBeep) And (Problem_Beep_level(y, 2) = False) Then
+                                ElseIf (ProblemTime(y) >= ProblemSecondsThirdBeep) And (Problem_Beep_level(y, 2) = False) Then
 
                                     For k = 1 To 3
                                         Beep()
@@ -1436,9 +1436,9 @@ TestTime_isUP:
                 conn = New MySqlConnection(ConnectionString)
                 conn.Open()
 
-                Dim selectQuery4 As String
-                selectQuery4 = "SELECT MAX(Session_ID) FROM Sessions"
-                MySQL_SaveSession = New MySqlDataAdapter(selectQuery4, conn)
+                Dim selectQuery As String
+                selectQuery = "SELECT MAX(Session_ID) FROM Sessions"
+                MySQL_SaveSession = New MySqlDataAdapter(selectQuery, conn)
                 MySQL_SaveSession.Fill(retrieveDB)
 
                 'Assign Session_ID Value for a test
@@ -1696,7 +1696,7 @@ TestTime_isUP:
     Private Sub btnAllProblems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllProblems.Click
 
 
-        Dim selectQuery1 As String = ""
+        Dim selectQuery As String = ""
         Dim da As MySqlDataAdapter = New MySqlDataAdapter
         Dim conn As MySqlConnection
         Dim ds As New DataSet
@@ -1753,15 +1753,15 @@ TestTime_isUP:
 
                 ' The session is matched by student and exact timestamp, and the problem, topic,
                 ' time and status come from a join of the three tables.
-                selectQuery1 = "select p.Problem_ID, p.Topic_ID, p.Level_Problem, p.Correct_Answer, p.Test_Type, t.Topic_Name, sp.Time_Spent, sp.Problem_Status"
-                selectQuery1 = selectQuery1 + " from Session_Problems sp, Problems p, Topics t WHERE (p.Problem_ID = sp.Problem_ID)"
-                selectQuery1 = selectQuery1 + " and sp.Session_ID in (select Session_ID FROM Sessions"
-                selectQuery1 = selectQuery1 + " WHERE Session_DateTime= @SessionDateTime"
-                selectQuery1 = selectQuery1 + " AND Student_ID= @StudentID) and p.Topic_ID = t.Topic_ID "
+                selectQuery = "select p.Problem_ID, p.Topic_ID, p.Level_Problem, p.Correct_Answer, p.Test_Type, t.Topic_Name, sp.Time_Spent, sp.Problem_Status"
+                selectQuery = selectQuery + " from Session_Problems sp, Problems p, Topics t WHERE (p.Problem_ID = sp.Problem_ID)"
+                selectQuery = selectQuery + " and sp.Session_ID in (select Session_ID FROM Sessions"
+                selectQuery = selectQuery + " WHERE Session_DateTime= @SessionDateTime"
+                selectQuery = selectQuery + " AND Student_ID= @StudentID) and p.Topic_ID = t.Topic_ID "
 
-                If RetrieveFailedProblems = True Then selectQuery1 = selectQuery1 + " AND sp.Problem_Status = 'Fail'"
+                If RetrieveFailedProblems = True Then selectQuery = selectQuery + " AND sp.Problem_Status = 'Fail'"
 
-                da = New MySqlDataAdapter(selectQuery1, conn)
+                da = New MySqlDataAdapter(selectQuery, conn)
                 ' The list text came from the stored Session_DateTime, and it is converted back
                 ' and formatted as yyyy-MM-dd HH:mm:ss to match the stored value to the second.
                 da.SelectCommand.Parameters.AddWithValue("@SessionDateTime", Convert.ToDateTime(cmbTestSessions.Text).ToString("yyyy-MM-dd HH:mm:ss"))
