@@ -2,7 +2,7 @@
 ''' Plain data holder for one problem result row. It does no validation, so empty or null strings
 ''' are stored unchanged.
 ''' </summary>
-Public Class BusinessObjects : Inherits Object
+Public Class BusinessObjects
 
     Private m_ProblemNumber As Integer
     Private m_TimeSpent As Double
